@@ -13,6 +13,7 @@ Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class insurance_sendrequesttocompany_aspx
     Inherits NS_DischargeRequest
+    Implements System.Web.SessionState.IRequiresSessionState
 
     ''' <summary>
     ''' These shared fields belong to the whole application domain. The first page instance fills
