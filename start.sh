@@ -29,7 +29,7 @@ mkdir -p src/Documents/Temp src/App_Data
 
 # PostgreSQL: Debian's cluster, a role and a database for the site.
 cluster=$(pg_lsclusters -h | awk 'NR==1 {print $1" "$2}')
-pg_ctlcluster $cluster start 2>/dev/null || true
+pg_ctlcluster $cluster start >/dev/null 2>&1 || true
 as_postgres() { runuser -u postgres -- psql -q -v ON_ERROR_STOP=1 "$@"; }
 as_postgres -c "DO \$\$BEGIN IF NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'insurance') THEN CREATE ROLE insurance LOGIN PASSWORD 'insurance'; END IF; END\$\$"
 if [ "$1" = fresh ]; then
@@ -45,7 +45,7 @@ fi
 mkdir -p "$run/ftp/PatientDocs/P1001/PreApprovalRequest"
 cp -n stubs/ClaimForm.pdf "$run/ftp/PatientDocs/P1001/PreApprovalRequest/" 2>/dev/null || true
 
-python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$run/mail" > "$run/mail.log" 2>&1 &
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$run/mail" > "$run/mail.log" 2>&1 &
 echo $! > "$run/mail.pid"
 mono stubs/ftp/bin/FtpServer.exe 2121 "$run/ftp" hospitalftp ftp-secret > "$run/ftp.log" 2>&1 &
 echo $! > "$run/ftp.pid"
