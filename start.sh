@@ -64,6 +64,7 @@ http {
         listen 127.0.0.1:8080;
         root $top/src;
         location /files/ { alias $run/ftp/; }
+        location ~ ^/(App_Data|obj)/ { return 404; }
         location / {
             fastcgi_pass 127.0.0.1:9000;
             include /etc/nginx/fastcgi_params;

@@ -67,7 +67,7 @@ Public Class JobTests
         Assert.Contains("ShowSuccess();", Save("op_Status", "I", "txt_queryasked", "Which room category?", "qryAskTo", "D"))
         Assert.Equal("I", Status(request))
 
-        browser.Open(request, "I")
+        Assert.Contains("<option selected=""selected"" value=""I"">Int. Query Asked</option>", browser.Open(request, "I"))
         Assert.Contains("Please change the status.", Save("op_Status", "I"))
         Assert.Contains("Please enter reply for internal query asked.", Save("op_Status", "S"))
         Assert.Contains("Please enter internal query to reply.", Save("op_Status", "E", "txt_queryreplied", ""))

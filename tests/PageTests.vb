@@ -32,6 +32,15 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub ErrorOfUnknownRequestIsLogged()
+        Dim ptNo As String = Guid.NewGuid().ToString("N")
+        Dim html As String = New Browser().Open(New TestRequest With {.ReqNo = "999999", .PtNo = ptNo}, "N")
+        Assert.Contains("id=""divLbl_PatientName""", html)
+        Dim log As String = IO.File.ReadAllText(IO.Path.Combine(RepoRoot, "src", "App_Data", "Error.log"))
+        Assert.Matches("Method : LoadPageContent , Exception: .* Exception Path : /Insurance/SendRequestToCompany.aspx\?ReqNo=999999&Pt_No=" & ptNo, log)
+    End Sub
+
+    <Fact>
     Public Sub RenderedPageHoldsItsScriptAndElements()
         Dim request As TestRequest = NewRequest()
         Dim browser As New Browser()
