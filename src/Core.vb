@@ -33,13 +33,9 @@ Namespace Cylaza.Mediware.CAS.Core
     Public Class InsuranceDto
     End Class
 
-    ''' <summary>The hospital table's columns and values that HospitalBLL.Retrieve selects by.</summary>
+    ''' <summary>What HospitalBLL.Retrieve selects: as readied by GetCriteria, every hospital.</summary>
     Public Class Criteria
-        Friend ReadOnly Conditions As New Dictionary(Of String, Object)
-
-        ''' <summary>Readies the criteria anew: no condition, so every hospital is selected.</summary>
         Public Function GetCriteria() As Criteria
-            Conditions.Clear()
             Return Me
         End Function
     End Class

@@ -86,14 +86,8 @@ Namespace Cylaza.Mediware.CAS.Domain
 
     Public Class HospitalBLL
         Public Function Retrieve(ByVal objCriteria As Core.Criteria) As List(Of Core.HospitalDto)
-            Dim sql As String = "SELECT * FROM hospital WHERE TRUE"
-            Dim values As New List(Of Object)
-            For Each condition As KeyValuePair(Of String, Object) In objCriteria.Conditions
-                sql &= " AND " & condition.Key & " = @p" & values.Count
-                values.Add(condition.Value)
-            Next
             Dim hospitals As New List(Of Core.HospitalDto)
-            For Each row As DataRow In New ClassDbFunctions().GetTable(sql & " ORDER BY HOC_CODE", values.ToArray()).Rows
+            For Each row As DataRow In New ClassDbFunctions().GetTable("SELECT * FROM hospital ORDER BY HOC_CODE").Rows
                 hospitals.Add(New Core.HospitalDto With {.HospitalName = row("HOC_NAME"), .HospitalAddress1 = row("HOC_ADDRESS1"),
                     .HospitalAddress2 = row("HOC_ADDRESS2"), .HospitalAddress3 = row("HOC_ADDRESS3"), .HospitalAddress4 = row("HOC_ADDRESS4"),
                     .mailserverip = row("HOC_MAILSERVERIP"), .smtpport = row("HOC_SMTPPORT"), .flashmail = row("HOC_FLASHMAIL"),
