@@ -82,10 +82,10 @@ Public Class NS_DischargeRequest
                     Exit Sub
                 End If
                 For Each smtp As Cylaza.Mediware.CAS.Core.HospitalDto In hosoitalinfo_list
-                    If smtp.mailserverip = "" Then smtp.mailserverip = "smtp.gmail.com"
+                    If smtp.mailserverip = "" Then smtp.mailserverip = ConfigurationManager.AppSettings("MailServer")
                     If smtp.flashmail = "" Then
-                        smtp.flashmail = "noreply@hospital.example"
-                        smtp.mailidpwd = "<SMTP_PASSWORD>"
+                        smtp.flashmail = ConfigurationManager.AppSettings("MailSender")
+                        smtp.mailidpwd = ConfigurationManager.AppSettings("MailPassword")
                         smtp.sslenable = 1
                     End If
                     Dim sourcePath As String = Server.MapPath("~/Insurance/html/InsurancePreapproval.html")
@@ -185,7 +185,7 @@ Public Class NS_DischargeRequest
 
                     msg.IsBodyHtml = True
                     msg2.IsBodyHtml = True
-                    body2 = Replace(body2, "[Head]", msg.Subject)
+                    body2 = Replace(body2, "[Head]", "Pre Approval Requested Details - " & divLbl_PatientName.InnerText)
                     body2 = Replace(body2, "[INSURANCE]", smtp.HospitalName)
                     body2 = Replace(body2, "[INSURANCEADDRESS]", smtp.HospitalAddress1 & ", " & smtp.HospitalAddress2 & smtp.HospitalAddress3 & ", " & smtp.HospitalAddress4)
                     body2 = Replace(body2, "[Date]", Date.Today.Date.ToString("dd/MMM/yyyy"))
@@ -214,6 +214,7 @@ Public Class NS_DischargeRequest
                                     If dtinsu.Rows(i)("EMAILREQ").ToString() = "N" Then
                                         msg.Dispose()
                                     Else
+                                        msg = New Net.Mail.MailMessage With {.IsBodyHtml = True}
                                         msg.Subject = " Pre Approval Requested Details  - " & divLbl_PatientName.InnerText
                                         msg.Body = body2
                                         msg.From = New Net.Mail.MailAddress(smtp.flashmail)
@@ -262,6 +263,8 @@ Public Class NS_DischargeRequest
                                             End If
                                             client.Port = smtp.smtpport
                                             client.Send(msg)
+                                            msg.Dispose()
+                                            client.Dispose()
                                         End If
                                     End If
                                 Else
@@ -290,6 +293,7 @@ Public Class NS_DischargeRequest
                                     If dtinsu.Rows(i)("EMAILREQ").ToString() = "N" Then
                                         msg.Dispose()
                                     Else
+                                        msg = New Net.Mail.MailMessage With {.IsBodyHtml = True}
                                         msg.Subject = " Pre Approval Requested Details   - " & divLbl_PatientName.InnerText
                                         msg.Body = body2
                                         msg.From = New Net.Mail.MailAddress(smtp.flashmail)
@@ -338,6 +342,8 @@ Public Class NS_DischargeRequest
                                             End If
                                             client.Port = smtp.smtpport
                                             client.Send(msg)
+                                            msg.Dispose()
+                                            client.Dispose()
                                         End If
                                     End If
                                 Else
@@ -440,6 +446,7 @@ Public Class NS_DischargeRequest
         Catch ex As Exception
             Dim GenFun = New GenFunction()
             GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Return (False).ToString
         End Try
         Return divId.ToString
     End Function
@@ -923,7 +930,7 @@ Public Class NS_DischargeRequest
                         Exit Sub
                     End If
 
-                    Dim isfileuploaded As Boolean = FileUpload(txt_fileupload.FileName, d, folderName, PatientfolderNAme + Request("PT_NO") + "/")
+                    Dim isfileuploaded As Boolean = FileUpload(txt_fileupload.FileName, d, folderName, PatientfolderNAme + ss(0).Trim + "/")
 
                     If isfileuploaded Then
                         RunScript("ShowError('Info','File uploaded successfully.');")
@@ -1069,6 +1076,7 @@ Public Class NS_DischargeRequest
             reqStream.Close()
 
             Dim ftpResponse As FtpWebResponse = DirectCast(req.GetResponse(), FtpWebResponse)
+            ftpResponse.Close()
             Return True
         Catch e As WebException
             Dim ftpResponse As FtpWebResponse = DirectCast(e.Response, FtpWebResponse)
@@ -1110,6 +1118,11 @@ Public Class NS_DischargeRequest
                     drNew.EndEdit()
                     dtImageNList.Rows.Add(drNew)
                     slno = slno + 1
+                ElseIf CType(gridclaimfile_list.Rows(iCount).FindControl("hidseq_cl"), HtmlInputHidden).Value = "" Then
+                    'file uploaded on the page: it no longer goes with the send or query
+                    Dim removed As String = CType(gridclaimfile_list.Rows(iCount).FindControl("txt_cl_filename"), HtmlInputText).Value
+                    Me.ViewState("items") = Replace(Me.ViewState("items"), removed + "~", "", 1, 1)
+                    If Me.ViewState("Pathforsent") <> Nothing AndAlso Me.ViewState("Pathforsent").EndsWith(removed) Then Me.ViewState("Pathforsent") = Nothing
                 End If
             Next
 
@@ -1136,7 +1149,7 @@ Public Class NS_DischargeRequest
             If ftpResponse.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
 
                 If InStr(ftpResponse.StatusDescription, "The system cannot find the path specified") > 0 Then
-                    If FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder) Then
+                    If FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder.Substring(0, patientfolder.TrimEnd("/"c).LastIndexOf("/") + 1)) Then
                         If FolderCreate(folder_name, userName, pass, ftpPath, patientfolder) Then
                             Return True
                         End If

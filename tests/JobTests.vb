@@ -38,6 +38,20 @@ Public Class JobTests
         Assert.Contains("City General Hospital", mail)
         Assert.Contains("Content-ID: <HospitalLogo.png>", mail, StringComparison.OrdinalIgnoreCase)
         Assert.Matches("filename=\d+DischargeSummary\.pdf", mail)
+
+        ' A second hospital mails the request as well, in a mail of its own.
+        Db.Execute("INSERT INTO hospital (HOC_CODE, HOC_NAME, HOC_MAILSERVERIP, HOC_SMTPPORT, HOC_FLASHMAIL) VALUES ('H02', 'Second Hospital', '127.0.0.1', 2525, 'insurance@second.example')")
+        Try
+            request = NewRequest()
+            browser.Open(request, "N")
+            Assert.Contains("ShowSuccess();", Save("op_Status", "S"))
+        Finally
+            Db.Execute("DELETE FROM hospital WHERE HOC_CODE = 'H02'")
+        End Try
+        Dim mails As List(Of String) = MailsFor(request.Name)
+        Assert.Equal(2, mails.Count)
+        Assert.All(mails, Sub(m) Assert.Contains("To: preauth@carelink.example" & vbLf, m))
+        Assert.All(mails, Sub(m) Assert.Single(Regex.Matches(m, "Content-ID: <HospitalLogo.png>", RegexOptions.IgnoreCase)))
     End Sub
 
     <Fact>
@@ -94,8 +108,19 @@ Public Class JobTests
         Assert.Equal({"Claim.pdf", "LabReport.pdf"}, browser.GridFiles())
         Assert.Equal("%PDF-1.1 lab", IO.File.ReadAllText(IO.Path.Combine(RepoRoot, "run", "ftp", "PatientDocs", request.PtNo, "PreApprovalRequest", "LabReport.pdf")))
 
+        ' A server without the patient documents folder yet.
+        Dim docs As String = IO.Path.Combine(RepoRoot, "run", "ftp", "PatientDocs")
+        IO.Directory.Move(docs, docs & ".kept")
+        Try
+            Assert.Contains("File uploaded successfully.", Upload("X Ray.png", "png"))
+            Assert.Equal("png", IO.File.ReadAllText(IO.Path.Combine(docs, request.PtNo, "PreApprovalRequest", "XRay.png")))
+        Finally
+            If IO.Directory.Exists(docs) Then IO.Directory.Delete(docs, True)
+            IO.Directory.Move(docs & ".kept", docs)
+        End Try
+
         Assert.Contains("Invalid file type.", Upload("notes.txt", "text"))
-        Assert.Equal({"Claim.pdf", "LabReport.pdf"}, browser.GridFiles())
+        Assert.Equal({"Claim.pdf", "LabReport.pdf", "XRay.png"}, browser.GridFiles())
         Assert.False(IO.File.Exists(IO.Path.Combine(RepoRoot, "run", "ftp", "PatientDocs", request.PtNo, "PreApprovalRequest", "notes.txt")))
     End Sub
 
@@ -115,6 +140,13 @@ Public Class JobTests
         Dim firstRow As String = browser.FormFields().Keys.First(Function(k) k.EndsWith("hidIqcSlno_cl"))
         browser.Post(Fields("__EVENTTARGET", "btngrdreload_cl", firstRow, ""))
         Assert.Equal({"Scan.png"}, browser.GridFiles())
+
+        ' The uploaded file taken off the grid is neither saved nor mailed with the send.
+        browser.Post(Fields("__EVENTTARGET", "btngrdreload_cl", firstRow, ""))
+        Assert.Empty(browser.GridFiles())
+        Assert.Contains("ShowSuccess();", Save("op_Status", "S"))
+        Assert.Equal("0", Db.GetValue("SELECT count(*) FROM insurance_document WHERE IDN_REQNO = @p0 AND IDC_STATUS = 'S'", CInt(request.ReqNo)).ToString())
+        Assert.DoesNotContain("Scan.png", Assert.Single(MailsFor(request.Name)))
         browser.Open(request, "N")
         Assert.Empty(browser.GridFiles())
     End Sub
