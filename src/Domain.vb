@@ -33,7 +33,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         ''' With action "Send": the request becomes sent (status S) with the remarks, user and time, and
         ''' the files named in Ins_SendFilePath become its documents at S. False when no request was updated.
         ''' </summary>
-        Public Function UpdateInsurencePreRequest(ByVal request As Core.InsurancePreRequestMasterDto, ByVal action As String, ByVal status As String) As Boolean
+        Public Function UpdateInsurancePreRequest(ByVal request As Core.InsurancePreRequestMasterDto, ByVal action As String, ByVal status As String) As Boolean
             Return objDb.GetValue("WITH r AS (UPDATE insurance_prerequest SET INS_STATUS = 'S', INS_SENDREMARKS = @p1, INS_SENDUSER = @p2, " &
                 "INS_SENDDATE = now() WHERE INS_SLNO = @p0 AND @p4 = 'Send' RETURNING INS_SLNO), " &
                 "d AS (INSERT INTO insurance_document (IDN_REQNO, IDN_FILEPATH, IDC_STATUS) " &
@@ -118,7 +118,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         End Sub
 
         ''' <summary>Withdraws the in-patient's discharge request; False when there was none.</summary>
-        Public Function CancelDischargeRequset(ByVal ipNo As String, ByVal userCode As String) As Boolean
+        Public Function CancelDischargeRequest(ByVal ipNo As String, ByVal userCode As String) As Boolean
             Return objDb.Execute("UPDATE inpatient SET IPD_DISREQDATE = NULL, IPD_DISREASON = NULL, IPD_DISREQUSER = @p1, IPD_DISREMARKS = NULL " &
                 "WHERE IPD_IPNO = @p0 AND IPD_DISREQDATE IS NOT NULL", ipNo, userCode) > 0
         End Function

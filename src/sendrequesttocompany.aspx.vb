@@ -48,11 +48,11 @@ Public Class NS_DischargeRequest
         Try
             Dim objPreAppBll As New Cylaza.Mediware.CAS.Domain.InsuranceBLL
             Dim insurancerequest As New Cylaza.Mediware.CAS.Core.InsurancePreRequestMasterDto
-            Dim hosoitalinfo_list As New List(Of HospitalDto)
+            Dim hospitalinfo_list As New List(Of HospitalDto)
             Dim objHospitalBll As New HospitalBLL
             Dim objCriteria As New Criteria
             objCriteria.GetCriteria()
-            hosoitalinfo_list = objHospitalBll.Retrieve(objCriteria)
+            hospitalinfo_list = objHospitalBll.Retrieve(objCriteria)
             Dim msg As New Net.Mail.MailMessage
             Dim msg2 As New Net.Mail.MailMessage
             Dim dtWeblink As DataTable = objPreAppBll.Getweblink
@@ -77,11 +77,11 @@ Public Class NS_DischargeRequest
                         Exit Sub
                     End If
                 End If
-                If objPreAppBll.UpdateInsurencePreRequest(insurancerequest, "Send", "") = False Then
+                If objPreAppBll.UpdateInsurancePreRequest(insurancerequest, "Send", "") = False Then
                     RunScript("ShowError('Error','Failed to Save');LoadQuery();")
                     Exit Sub
                 End If
-                For Each smtp As Cylaza.Mediware.CAS.Core.HospitalDto In hosoitalinfo_list
+                For Each smtp As Cylaza.Mediware.CAS.Core.HospitalDto In hospitalinfo_list
                     If smtp.mailserverip = "" Then smtp.mailserverip = ConfigurationManager.AppSettings("MailServer")
                     If smtp.flashmail = "" Then
                         smtp.flashmail = ConfigurationManager.AppSettings("MailSender")
@@ -409,7 +409,7 @@ Public Class NS_DischargeRequest
         Dim flag As String = paramData("flag")
         Try
             Dim objbll As New InsuranceBLL
-            Dim iEdiErr As Integer = 0
+            Dim iErrCount As Integer = 0
             Dim GenFn As New GenFunction
             Dim bCodeOK As Boolean
             'add attachment 1 uploads
@@ -420,7 +420,7 @@ Public Class NS_DischargeRequest
                 Else
                     bCodeOK = objbll.SaveFilePath(slno, "A", type, IIf(type = "IP", pt_no, vscslno), "A", flag, "")
                     If bCodeOK = False Then
-                        iEdiErr = iEdiErr + 1
+                        iErrCount = iErrCount + 1
                         divId = "A"
                     End If
                 End If
@@ -433,12 +433,12 @@ Public Class NS_DischargeRequest
                 Else
                     bCodeOK = objbll.SaveFilePath(slno, "P", type, IIf(type = "IP", pt_no, vscslno), "C", flag, "")
                     If bCodeOK = False Then
-                        iEdiErr = iEdiErr + 1
+                        iErrCount = iErrCount + 1
                         divId = "C"
                     End If
                 End If
             End If
-            If iEdiErr <> 0 Then
+            If iErrCount <> 0 Then
                 'handle error 
                 Return (False).ToString
 
@@ -455,9 +455,9 @@ Public Class NS_DischargeRequest
         Try
             Dim objPatInfBll As New InsuranceBLL
             Dim insDtls_prerequest As DataTable = New DataTable
-            Dim hospitalTable As DataTable
+            Dim dtImageNList As DataTable
             Dim filteredTable As DataTable
-            Dim hospitalRow As DataRow
+            Dim drNew As DataRow
             Dim dtWeblink As DataTable
             Dim GenFn As New GenFunction
             Dim patientappendimage As String
@@ -558,14 +558,14 @@ Public Class NS_DischargeRequest
             Else
                 patientappendimage = dtWeblink.Rows(0).Item(0).ToString
             End If
-            hospitalTable = New DataTable
+            dtImageNList = New DataTable
             filteredTable = New DataTable
             Dim iCount As Integer = 0
-            hospitalTable.Columns.Add("SlNo")
-            hospitalTable.Columns.Add("sfpath")
-            hospitalTable.Columns.Add("sfilepath")
-            hospitalTable.Columns.Add("IQC_SLNO")
-            hospitalTable.Columns.Add("IDN_SEQUENCE")
+            dtImageNList.Columns.Add("SlNo")
+            dtImageNList.Columns.Add("sfpath")
+            dtImageNList.Columns.Add("sfilepath")
+            dtImageNList.Columns.Add("IQC_SLNO")
+            dtImageNList.Columns.Add("IDN_SEQUENCE")
 
             If Not IsDBNull(insDtls_prerequest.Rows(0)("filepath")) Then
 
@@ -597,20 +597,20 @@ Public Class NS_DischargeRequest
 
                 For iCount = 0 To filteredTable.Rows.Count - 1
                     slno = Val(iCount) + 1
-                    hospitalRow = hospitalTable.NewRow
-                    hospitalRow.Item("SlNo") = slno
-                    hospitalRow.Item("sfpath") = filteredTable.Rows(iCount)("filepath").ToString()
-                    hospitalRow.Item("sfilepath") = patientappendimage + "/" + PatientfolderNAme + hdn_patientno.Value + "/" + hidFolderName.Value.Trim() + "/" & filteredTable.Rows(iCount)("filepath")
-                    hospitalRow.Item("IQC_SLNO") = filteredTable.Rows(iCount)("IQC_SLNO").ToString()
-                    hospitalRow.Item("IDN_SEQUENCE") = filteredTable.Rows(iCount)("IDN_SEQUENCE").ToString()
-                    hospitalRow.EndEdit()
-                    hospitalTable.Rows.Add(hospitalRow)
+                    drNew = dtImageNList.NewRow
+                    drNew.Item("SlNo") = slno
+                    drNew.Item("sfpath") = filteredTable.Rows(iCount)("filepath").ToString()
+                    drNew.Item("sfilepath") = patientappendimage + "/" + PatientfolderNAme + hdn_patientno.Value + "/" + hidFolderName.Value.Trim() + "/" & filteredTable.Rows(iCount)("filepath")
+                    drNew.Item("IQC_SLNO") = filteredTable.Rows(iCount)("IQC_SLNO").ToString()
+                    drNew.Item("IDN_SEQUENCE") = filteredTable.Rows(iCount)("IDN_SEQUENCE").ToString()
+                    drNew.EndEdit()
+                    dtImageNList.Rows.Add(drNew)
                 Next
                 Dim v As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1
                 Dim y As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().Length - (insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1)
-                Dim x As String = insDtls_prerequest.Rows(0)("sfilepath").ToString()
-                Me.ViewState("Weburlreplcd") = x
-                _a_claim.InnerText = x
+                Dim claimFileName As String = insDtls_prerequest.Rows(0)("sfilepath").ToString()
+                Me.ViewState("Weburlreplcd") = claimFileName
+                _a_claim.InnerText = claimFileName
                 ImgClaim.Visible = True
                 hdnCheckFileUploaded1.Value = "3"
                 RunScript("$('#ImgClaim').show();")
@@ -624,17 +624,17 @@ Public Class NS_DischargeRequest
             If gridclaimfile_list.Rows.Count > 0 Then
                 If (Me.ViewState("Weburlreplcd") <> Nothing Or Me.ViewState("Weburlreplcd") <> "") Then
                     iCount = gridclaimfile_list.Rows.Count - 1
-                    hospitalRow = hospitalTable.NewRow
-                    hospitalRow.Item("SlNo") = Val(iCount) + 1
-                    hospitalRow.Item("sfpath") = CType(gridclaimfile_list.Rows(iCount).FindControl("txt_cl_filename"), HtmlInputText).Value
-                    hospitalRow.Item("sfilepath") = CType(gridclaimfile_list.Rows(iCount).FindControl("hid_cl_filepath"), HtmlInputHidden).Value
-                    hospitalRow.Item("IQC_SLNO") = CType(gridclaimfile_list.Rows(iCount).FindControl("hidIqcSlno_cl"), HtmlInputHidden).Value
-                    hospitalRow.Item("IDN_SEQUENCE") = CType(gridclaimfile_list.Rows(iCount).FindControl("hidseq_cl"), HtmlInputHidden).Value
-                    hospitalRow.EndEdit()
-                    hospitalTable.Rows.Add(hospitalRow)
+                    drNew = dtImageNList.NewRow
+                    drNew.Item("SlNo") = Val(iCount) + 1
+                    drNew.Item("sfpath") = CType(gridclaimfile_list.Rows(iCount).FindControl("txt_cl_filename"), HtmlInputText).Value
+                    drNew.Item("sfilepath") = CType(gridclaimfile_list.Rows(iCount).FindControl("hid_cl_filepath"), HtmlInputHidden).Value
+                    drNew.Item("IQC_SLNO") = CType(gridclaimfile_list.Rows(iCount).FindControl("hidIqcSlno_cl"), HtmlInputHidden).Value
+                    drNew.Item("IDN_SEQUENCE") = CType(gridclaimfile_list.Rows(iCount).FindControl("hidseq_cl"), HtmlInputHidden).Value
+                    drNew.EndEdit()
+                    dtImageNList.Rows.Add(drNew)
                 End If
             End If
-            gridclaimfile_list.DataSource = hospitalTable
+            gridclaimfile_list.DataSource = dtImageNList
             gridclaimfile_list.DataBind()
         Catch ex As Exception
             Dim GenFun = New GenFunction()
@@ -646,9 +646,9 @@ Public Class NS_DischargeRequest
         Try
             Dim objPatInfBll As New InsuranceBLL
             Dim insDtls_prerequest As DataTable = New DataTable
-            Dim hospitalTable As DataTable
+            Dim dtImageNList As DataTable
             Dim filteredTable As DataTable
-            Dim hospitalRow As DataRow
+            Dim drNew As DataRow
             Dim dtWeblink As DataTable
             Dim GenFn As New GenFunction
             Dim patientappendimage As String
@@ -745,14 +745,14 @@ Public Class NS_DischargeRequest
             Else
                 patientappendimage = dtWeblink.Rows(0).Item(0).ToString
             End If
-            hospitalTable = New DataTable
+            dtImageNList = New DataTable
             filteredTable = New DataTable
             Dim iCount As Integer = 0
-            hospitalTable.Columns.Add("SlNo")
-            hospitalTable.Columns.Add("sfpath")
-            hospitalTable.Columns.Add("sfilepath")
-            hospitalTable.Columns.Add("IQC_SLNO")
-            hospitalTable.Columns.Add("IDN_SEQUENCE")
+            dtImageNList.Columns.Add("SlNo")
+            dtImageNList.Columns.Add("sfpath")
+            dtImageNList.Columns.Add("sfilepath")
+            dtImageNList.Columns.Add("IQC_SLNO")
+            dtImageNList.Columns.Add("IDN_SEQUENCE")
             If Not IsDBNull(insDtls_prerequest.Rows(0)("filepath")) Then
 
                 ImgClaim.Visible = False
@@ -778,20 +778,20 @@ Public Class NS_DischargeRequest
 
                     For iCount = 0 To filteredTable.Rows.Count - 1
                         slno = Val(iCount) + 1
-                        hospitalRow = hospitalTable.NewRow
-                        hospitalRow.Item("SlNo") = slno
-                        hospitalRow.Item("sfpath") = filteredTable.Rows(iCount)("filepath").ToString()
-                        hospitalRow.Item("sfilepath") = patientappendimage + "/" + PatientfolderNAme + hdn_patientno.Value + "/" + hidFolderName.Value.Trim() + "/" & filteredTable.Rows(iCount)("filepath")
-                        hospitalRow.Item("IQC_SLNO") = filteredTable.Rows(iCount)("IQC_SLNO").ToString()
-                        hospitalRow.Item("IDN_SEQUENCE") = filteredTable.Rows(iCount)("IDN_SEQUENCE").ToString()
-                        hospitalRow.EndEdit()
-                        hospitalTable.Rows.Add(hospitalRow)
+                        drNew = dtImageNList.NewRow
+                        drNew.Item("SlNo") = slno
+                        drNew.Item("sfpath") = filteredTable.Rows(iCount)("filepath").ToString()
+                        drNew.Item("sfilepath") = patientappendimage + "/" + PatientfolderNAme + hdn_patientno.Value + "/" + hidFolderName.Value.Trim() + "/" & filteredTable.Rows(iCount)("filepath")
+                        drNew.Item("IQC_SLNO") = filteredTable.Rows(iCount)("IQC_SLNO").ToString()
+                        drNew.Item("IDN_SEQUENCE") = filteredTable.Rows(iCount)("IDN_SEQUENCE").ToString()
+                        drNew.EndEdit()
+                        dtImageNList.Rows.Add(drNew)
                     Next
                     Dim v As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1
                     Dim y As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().Length - (insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1)
-                    Dim x As String = insDtls_prerequest.Rows(0)("sfilepath").ToString()
-                    Me.ViewState("Weburlreplcd") = x
-                    _a_claim.InnerText = x
+                    Dim claimFileName As String = insDtls_prerequest.Rows(0)("sfilepath").ToString()
+                    Me.ViewState("Weburlreplcd") = claimFileName
+                    _a_claim.InnerText = claimFileName
                     ImgClaim.Visible = True
 
                     hdnCheckFileUploaded1.Value = "3"
@@ -809,7 +809,7 @@ Public Class NS_DischargeRequest
                 ImgClaim.Visible = False
                 RunScript("$('#ImgClaim').hide();")
             End If
-            gridclaimfile_list.DataSource = hospitalTable
+            gridclaimfile_list.DataSource = dtImageNList
             gridclaimfile_list.DataBind()
         Catch ex As Exception
             Dim GenFun = New GenFunction()
@@ -863,7 +863,7 @@ Public Class NS_DischargeRequest
             Dim bll As New InPatientBLL
             Dim sIPNo As String = Request.QueryString("IpNo").ToString
             Dim sUserCode As String = Session("UserCode").ToString
-            Return bll.CancelDischargeRequset(sIPNo, sUserCode)
+            Return bll.CancelDischargeRequest(sIPNo, sUserCode)
         Catch ex As Exception
             Dim GenFun = New GenFunction()
             GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
@@ -881,8 +881,8 @@ Public Class NS_DischargeRequest
     Public Sub uploadfile()
         Dim objPhyFileBll As New PhyFileBLL
         Dim dtPhyFile As New DataTable
-        Dim d As String = Server.MapPath(".") & "\..\Documents\Temp\"
-        Dim ss As String() = divLbl_pId.InnerText.Split("/")
+        Dim tempFolder As String = Server.MapPath(".") & "\..\Documents\Temp\"
+        Dim patientIdParts As String() = divLbl_pId.InnerText.Split("/")
         Dim PatientfolderNAme As String = ""
 
         hidFolderName.Value = "PreApprovalRequest"
@@ -898,7 +898,7 @@ Public Class NS_DischargeRequest
                 PatientfolderNAme = PatientfolderNAme + "/"
             End If
         End If
-        Dim folderName As String = PatientfolderNAme + ss(0).Trim + "/" + hidFolderName.Value.Trim + "/"
+        Dim folderName As String = PatientfolderNAme + patientIdParts(0).Trim + "/" + hidFolderName.Value.Trim + "/"
         Dim objPOP As New ClassDbFunctions
 
 
@@ -930,7 +930,7 @@ Public Class NS_DischargeRequest
                         Exit Sub
                     End If
 
-                    Dim isfileuploaded As Boolean = FileUpload(txt_fileupload.FileName, d, folderName, PatientfolderNAme + ss(0).Trim + "/")
+                    Dim isfileuploaded As Boolean = FileUpload(txt_fileupload.FileName, tempFolder, folderName, PatientfolderNAme + patientIdParts(0).Trim + "/")
 
                     If isfileuploaded Then
                         RunScript("ShowError('Info','File uploaded successfully.');")
@@ -988,16 +988,16 @@ Public Class NS_DischargeRequest
                 If name.Length > 1 Then
                     fname = fname & "." & name(1)
                 End If
-                Dim d As String() = New String(5) {}
+                Dim dateParts As String() = New String(5) {}
 
-                d(0) = DateTime.Now.Day.ToString().Trim()
-                d(1) = DateTime.Now.Month.ToString().Trim()
-                d(2) = DateTime.Now.Year.ToString().Trim()
-                d(3) = DateTime.Now.Hour.ToString().Trim()
-                d(4) = DateTime.Now.Minute.ToString().Trim()
-                d(5) = DateTime.Now.Second.ToString().Trim
+                dateParts(0) = DateTime.Now.Day.ToString().Trim()
+                dateParts(1) = DateTime.Now.Month.ToString().Trim()
+                dateParts(2) = DateTime.Now.Year.ToString().Trim()
+                dateParts(3) = DateTime.Now.Hour.ToString().Trim()
+                dateParts(4) = DateTime.Now.Minute.ToString().Trim()
+                dateParts(5) = DateTime.Now.Second.ToString().Trim
 
-                Dim ts As String = String.Concat(d)
+                Dim ts As String = String.Concat(dateParts)
                 txt_fileupload.SaveAs(sFilePath + ts + fname)
                 Me.ViewState("Pathforsent") = sFilePath + ts + fname
                 uploadfile(sFilePath + ts + fname, ftp + "/" + folderName + "/" + fname, userName, pass)

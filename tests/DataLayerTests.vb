@@ -13,14 +13,14 @@ Public Class DataLayerTests
     Public Sub SendMarksRequestSentWithRemarksAndFiles()
         Dim request As TestRequest = NewRequest()
         Dim dto As New InsurancePreRequestMasterDto With {.EditUser = "U01", .InsurancePreReqSlNo = request.ReqNo, .Ins_Send_Remarks = "Urgent", .Ins_SendFilePath = "a.pdf~b.png~", .Type = "P"}
-        Assert.True(objBll.UpdateInsurencePreRequest(dto, "Send", ""))
+        Assert.True(objBll.UpdateInsurancePreRequest(dto, "Send", ""))
         Dim row As DataRow = Db.GetTable("SELECT * FROM insurance_prerequest WHERE INS_SLNO = @p0", CInt(request.ReqNo)).Rows(0)
         Assert.Equal("S|Urgent|U01", row("INS_STATUS") & "|" & row("INS_SENDREMARKS") & "|" & row("INS_SENDUSER"))
         Assert.False(IsDBNull(row("INS_SENDDATE")))
         Assert.Equal("Claim.pdf:N:A,a.pdf:S:A,b.png:S:A", DocumentStatuses(request))
 
         dto.InsurancePreReqSlNo = "999999"
-        Assert.False(objBll.UpdateInsurencePreRequest(dto, "Send", ""))
+        Assert.False(objBll.UpdateInsurancePreRequest(dto, "Send", ""))
     End Sub
 
     <Fact>
@@ -49,12 +49,12 @@ Public Class DataLayerTests
         Dim ipNo As String = "IP" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Db.Execute("INSERT INTO inpatient (IPD_IPNO, IPD_PTNO, IPD_ADMITDATE) VALUES (@p0, 'P1001', '2026-12-10')", ipNo)
         Dim objInPatient As New InPatientBLL
-        Assert.False(objInPatient.CancelDischargeRequset(ipNo, "U01"))
+        Assert.False(objInPatient.CancelDischargeRequest(ipNo, "U01"))
         objInPatient.RequestDischarge(ipNo, "U01", "20/12/2026", "R", "")
         Assert.Equal("2026-12-20|R|U01", Db.GetValue("SELECT IPD_DISREQDATE || '|' || IPD_DISREASON || '|' || IPD_DISREQUSER FROM inpatient WHERE IPD_IPNO = @p0", ipNo))
-        Assert.True(objInPatient.CancelDischargeRequset(ipNo, "U01"))
+        Assert.True(objInPatient.CancelDischargeRequest(ipNo, "U01"))
         Assert.True(IsDBNull(Db.GetValue("SELECT IPD_DISREQDATE FROM inpatient WHERE IPD_IPNO = @p0", ipNo)))
-        Assert.False(objInPatient.CancelDischargeRequset(ipNo, "U01"))
+        Assert.False(objInPatient.CancelDischargeRequest(ipNo, "U01"))
     End Sub
 
 End Class
