@@ -30,9 +30,6 @@ Namespace Cylaza.Mediware.CAS.Core
         Public Property FtpPassword As String
     End Class
 
-    Public Class InsuranceDto
-    End Class
-
     ''' <summary>What HospitalBLL.Retrieve selects: as readied by GetCriteria, every hospital.</summary>
     Public Class Criteria
         Public Function GetCriteria() As Criteria

@@ -105,9 +105,6 @@ Namespace Cylaza.Mediware.CAS.Domain
         End Function
     End Class
 
-    Public Class PhyFileBLL
-    End Class
-
     Public Class InPatientBLL
         Private ReadOnly objDb As New ClassDbFunctions
 

@@ -30,8 +30,7 @@ Public Class NS_DischargeRequest
                 ViewState("sFileTypes") = ConfigurationManager.AppSettings("DocumentFileTypes")
 
                 Dim sFileTypes As String() = ViewState("sFileTypes").ToString.Split(",")
-                Dim lbltypeNames_ As String = String.Join(", ", sFileTypes.ToArray())
-                lbltypeNames.Text = lbltypeNames_
+                lbltypeNames.Text = String.Join(", ", sFileTypes)
 
                 hdnFIleTypes.Value = "Upload " + lbltypeNames.Text + " Files"
 
@@ -54,7 +53,6 @@ Public Class NS_DischargeRequest
             objCriteria.GetCriteria()
             hospitalinfo_list = objHospitalBll.Retrieve(objCriteria)
             Dim msg As New Net.Mail.MailMessage
-            Dim msg2 As New Net.Mail.MailMessage
             Dim dtWeblink As DataTable = objPreAppBll.Getweblink
             If lblClaim.Value = "" Then
                 Me.ViewState("Weburlreplcd") = ""
@@ -91,11 +89,7 @@ Public Class NS_DischargeRequest
                     Dim sourcePath As String = Server.MapPath("~/Insurance/html/InsurancePreapproval.html")
                     Dim fileHTML As New FileInfo(sourcePath)
                     Dim reader As StreamReader = fileHTML.OpenText()
-                    Dim htmlmsg2 As String = ""
-                    Dim body2 As String = ""
-
-                    htmlmsg2 = Server.HtmlDecode(reader.ReadToEnd())
-                    body2 = htmlmsg2
+                    Dim body2 As String = Server.HtmlDecode(reader.ReadToEnd())
                     reader.Close()
                     Dim stringBuilder2 As Text.StringBuilder = New System.Text.StringBuilder()
                     stringBuilder2.AppendLine("<table class='TableData' cellspacing='0' cellpadding='4' style='width:100%;'>")
@@ -184,7 +178,6 @@ Public Class NS_DischargeRequest
 
 
                     msg.IsBodyHtml = True
-                    msg2.IsBodyHtml = True
                     body2 = Replace(body2, "[Head]", "Pre Approval Requested Details - " & divLbl_PatientName.InnerText)
                     body2 = Replace(body2, "[INSURANCE]", smtp.HospitalName)
                     body2 = Replace(body2, "[INSURANCEADDRESS]", smtp.HospitalAddress1 & ", " & smtp.HospitalAddress2 & smtp.HospitalAddress3 & ", " & smtp.HospitalAddress4)
@@ -410,7 +403,6 @@ Public Class NS_DischargeRequest
         Try
             Dim objbll As New InsuranceBLL
             Dim iErrCount As Integer = 0
-            Dim GenFn As New GenFunction
             Dim bCodeOK As Boolean
             'add attachment 1 uploads
             If divId = "A" Then
@@ -448,7 +440,7 @@ Public Class NS_DischargeRequest
             GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             Return (False).ToString
         End Try
-        Return divId.ToString
+        Return divId
     End Function
 
     Private Sub LoadPageContent()
@@ -459,9 +451,7 @@ Public Class NS_DischargeRequest
             Dim filteredTable As DataTable
             Dim drNew As DataRow
             Dim dtWeblink As DataTable
-            Dim GenFn As New GenFunction
             Dim patientappendimage As String
-            Dim docode As String = ""
             hdnSlno.Value = Request.QueryString("ReqNo")
             hdn_patientno.Value = Request.QueryString("Pt_No")
 
@@ -596,7 +586,7 @@ Public Class NS_DischargeRequest
                 filteredTable = insDtls_prerequest.DefaultView.ToTable()
 
                 For iCount = 0 To filteredTable.Rows.Count - 1
-                    slno = Val(iCount) + 1
+                    slno = iCount + 1
                     drNew = dtImageNList.NewRow
                     drNew.Item("SlNo") = slno
                     drNew.Item("sfpath") = filteredTable.Rows(iCount)("filepath").ToString()
@@ -606,8 +596,6 @@ Public Class NS_DischargeRequest
                     drNew.EndEdit()
                     dtImageNList.Rows.Add(drNew)
                 Next
-                Dim v As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1
-                Dim y As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().Length - (insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1)
                 Dim claimFileName As String = insDtls_prerequest.Rows(0)("sfilepath").ToString()
                 Me.ViewState("Weburlreplcd") = claimFileName
                 _a_claim.InnerText = claimFileName
@@ -625,7 +613,7 @@ Public Class NS_DischargeRequest
                 If (Me.ViewState("Weburlreplcd") <> Nothing Or Me.ViewState("Weburlreplcd") <> "") Then
                     iCount = gridclaimfile_list.Rows.Count - 1
                     drNew = dtImageNList.NewRow
-                    drNew.Item("SlNo") = Val(iCount) + 1
+                    drNew.Item("SlNo") = iCount + 1
                     drNew.Item("sfpath") = CType(gridclaimfile_list.Rows(iCount).FindControl("txt_cl_filename"), HtmlInputText).Value
                     drNew.Item("sfilepath") = CType(gridclaimfile_list.Rows(iCount).FindControl("hid_cl_filepath"), HtmlInputHidden).Value
                     drNew.Item("IQC_SLNO") = CType(gridclaimfile_list.Rows(iCount).FindControl("hidIqcSlno_cl"), HtmlInputHidden).Value
@@ -650,9 +638,7 @@ Public Class NS_DischargeRequest
             Dim filteredTable As DataTable
             Dim drNew As DataRow
             Dim dtWeblink As DataTable
-            Dim GenFn As New GenFunction
             Dim patientappendimage As String
-            Dim docode As String = ""
             hdnSlno.Value = Request.QueryString("ReqNo")
             hdn_patientno.Value = Request.QueryString("Pt_No")
 
@@ -777,7 +763,7 @@ Public Class NS_DischargeRequest
                 If filteredTable.Rows.Count > 0 Then
 
                     For iCount = 0 To filteredTable.Rows.Count - 1
-                        slno = Val(iCount) + 1
+                        slno = iCount + 1
                         drNew = dtImageNList.NewRow
                         drNew.Item("SlNo") = slno
                         drNew.Item("sfpath") = filteredTable.Rows(iCount)("filepath").ToString()
@@ -787,8 +773,6 @@ Public Class NS_DischargeRequest
                         drNew.EndEdit()
                         dtImageNList.Rows.Add(drNew)
                     Next
-                    Dim v As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1
-                    Dim y As Integer = insDtls_prerequest.Rows(0)("sfilepath").ToString().Length - (insDtls_prerequest.Rows(0)("sfilepath").ToString().LastIndexOf("/") + 1)
                     Dim claimFileName As String = insDtls_prerequest.Rows(0)("sfilepath").ToString()
                     Me.ViewState("Weburlreplcd") = claimFileName
                     _a_claim.InnerText = claimFileName
@@ -840,7 +824,6 @@ Public Class NS_DischargeRequest
     Public Function RequestDischarge() As Boolean
         Try
             Dim bll As New InPatientBLL
-            Dim Gen As New GenFunction
             Dim sIPNo As String = Request.QueryString("IpNo").ToString
             Dim sUserCode As String = Session("UserCode").ToString
             If hidSelectedDate.Value.Trim.Length = 0 Then
@@ -879,8 +862,6 @@ Public Class NS_DischargeRequest
         End If
     End Sub
     Public Sub uploadfile()
-        Dim objPhyFileBll As New PhyFileBLL
-        Dim dtPhyFile As New DataTable
         Dim tempFolder As String = Server.MapPath(".") & "\..\Documents\Temp\"
         Dim patientIdParts As String() = divLbl_pId.InnerText.Split("/")
         Dim PatientfolderNAme As String = ""
@@ -899,7 +880,6 @@ Public Class NS_DischargeRequest
             End If
         End If
         Dim folderName As String = PatientfolderNAme + patientIdParts(0).Trim + "/" + hidFolderName.Value.Trim + "/"
-        Dim objPOP As New ClassDbFunctions
 
 
         Try
@@ -953,21 +933,13 @@ Public Class NS_DischargeRequest
 
     Private Function FileUpload(FileName As String, sFilePath As String, folderName As String, patientfolder As String) As Boolean
         Dim objInsurance As New Cylaza.Mediware.CAS.Domain.InsuranceBLL
-        Dim customer As New Cylaza.Mediware.CAS.Core.InsuranceDto
-        Dim objPOP As New ClassDbFunctions
 
         Dim ftp As String = ""
-        ftp = ""
         Dim userName As String = ""
         Dim pass As String = ""
-        userName = ""
-        pass = ""
         Try
-            Dim objSettingsBll As SettingsBLL
-            objSettingsBll = New Cylaza.Mediware.CAS.Domain.SettingsBLL()
-            Dim hsOfSettingsDto As HospitalSettingsDto
-            hsOfSettingsDto = New HospitalSettingsDto()
-            hsOfSettingsDto = objSettingsBll.GetHospitalSettings()
+            Dim objSettingsBll As New SettingsBLL
+            Dim hsOfSettingsDto As HospitalSettingsDto = objSettingsBll.GetHospitalSettings()
             Dim name() As String
             name = New String(2) {}
             ftp = hsOfSettingsDto.FtpImagePath
@@ -1008,10 +980,7 @@ Public Class NS_DischargeRequest
 
                 If fname <> "" Then
                     Dim dtImageNList As New DataTable
-                    Dim dtImgListCopy As New DataTable
-                    Dim slno As String = ""
                     Dim iCount As Integer = 0
-                    Dim secondCheck As Boolean = False
                     Me.ViewState("items") += fname + "~"
                     dtImageNList.Columns.Add("SlNo")
                     dtImageNList.Columns.Add("sfpath")
@@ -1034,9 +1003,8 @@ Public Class NS_DischargeRequest
                         End If
                     Next
                     dtImageNList.Rows.Add(iCount + 1, fname, Weburl + "/" + folderName + "/" + fname, hdnSlno.Value, "")
-                    dtImgListCopy.Merge(dtImageNList)
 
-                    gridclaimfile_list.DataSource = dtImgListCopy
+                    gridclaimfile_list.DataSource = dtImageNList
                     gridclaimfile_list.DataBind()
 
                     ImgClaim.Visible = True
@@ -1096,7 +1064,6 @@ Public Class NS_DischargeRequest
         Dim dtImageNList As New DataTable
         Dim drNew As DataRow
         Dim slno As Integer = 1
-        Dim secondSlNo As String = ""
         Dim iCount As Integer = 0
         Try
             dtImageNList.Columns.Add("SlNo")
@@ -1110,7 +1077,7 @@ Public Class NS_DischargeRequest
 
                 If CType(gridclaimfile_list.Rows(iCount).FindControl("hidIqcSlno_cl"), HtmlInputHidden).Value <> "" Then
                     drNew = dtImageNList.NewRow
-                    drNew.Item("SlNo") = Val(slno)
+                    drNew.Item("SlNo") = slno
                     drNew.Item("sfpath") = CType(gridclaimfile_list.Rows(iCount).FindControl("txt_cl_filename"), HtmlInputText).Value
                     drNew.Item("sfilepath") = CType(gridclaimfile_list.Rows(iCount).FindControl("hid_cl_filepath"), HtmlInputHidden).Value
                     drNew.Item("IQC_SLNO") = CType(gridclaimfile_list.Rows(iCount).FindControl("hidIqcSlno_cl"), HtmlInputHidden).Value
