@@ -1,4 +1,4 @@
-''' <summary>Opening a request (job 1), the sign-in check before it, and the page's view.</summary>
+''' <summary>Opening a request, the sign-in check before it, and the page's view.</summary>
 Public Class PageTests
 
     <Fact>
